@@ -671,7 +671,7 @@ Public Class frmGraph
         For iFilecount As Integer = 0 To strFiles.Length - 1
             Dim sensorData As New List(Of Byte())
             Dim iLength As New List(Of Integer)
-            Dim strFilename As String = strFiles(iFilecount).Replace(_sPathOriginal & "\", "")
+            Dim strFilename As String = IO.Path.GetFileName(strFiles(iFilecount))
             Dim strPath As String = strFiles(iFilecount)
             Dim fs = New FileStream(strPath, FileMode.Open)
             Dim header(255) As Byte
