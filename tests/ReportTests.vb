@@ -31,7 +31,8 @@ Public Class ReportTests
         Dim tilts As New Dictionary(Of String, Double()) From {
             {"east", {-1.0, 0.0}}, {"north", {0.0, -1.0}}, {"south west", {1.0, 1.0}}, {"north west", {1.0, -1.0}}}
         For Each tilt In tilts
-            Tsw(IO.Path.Combine(folder, tilt.Key & ".tsw"), start, 40, Function(i) If(i = 5, {tilt.Value(0), tilt.Value(1), 0, 300}, {0.0, 0.0, 0, 300}))
+            Dim farthest As Double() = {tilt.Value(0), tilt.Value(1), 0, 300}
+            Tsw(IO.Path.Combine(folder, tilt.Key & ".tsw"), start, 40, Function(i) If(i = 5, farthest, {0.0, 0.0, 0, 300}))
         Next
         Dim reading As New SensorReading1
         Call New TreeSensorProcess().ProcessReport(reading, folder, "")
