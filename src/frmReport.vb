@@ -17,8 +17,8 @@ Public Class frmReport
     Private Sub cmdCreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreate.Click
         Try
             Dim reading As New ServiceReference1.SensorReading1
-            Dim process As New TreeSensorProcess()
-            process.ProcessReport(reading, txtFolder.Text, txtControlFolder.Text)
+            Dim sensorProcess As New TreeSensorProcess()
+            sensorProcess.ProcessReport(reading, txtFolder.Text, txtControlFolder.Text)
 
             Dim client As New ServiceReference1.DataServiceSoapClient()
             Dim report() As Byte = client.CreateReport(txtClient.Text, reading)

@@ -8,7 +8,7 @@ Public Class ReportTests
     <Fact>
     Public Sub TheSkimTakesTheStartTimeTheMeansAndTheFarthestRecord()
         Dim folder As String = NewFolder()
-        ' 40 records at (0.2, 0.4, 0.1), but record 17 at (1.2, -0.6); temperatures 300 and 340.
+        ' 1240 records at (0.2, 0.4, 0.1) but record 17 at (1.2, -0.6); a temperature group a minute: 300, 340.
         Tsw(IO.Path.Combine(folder, "a.tsw"), start, 1240, Function(i) If(i = 17, {1.2, -0.6, 0.1, 300.0}, {0.2, 0.4, 0.1, 300 + 40 * (i \ 1200)}))
         Dim reading As New SensorReading1
         Call New TreeSensorProcess().ProcessReport(reading, folder, "")
