@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Builds the program, the stand-ins in stubs/ and the tests, then runs all tests. The tests need
 # a display (run this under xvfb-run), socat, and the report server stand-in, which this starts.
+# They run one at a time: libgdiplus, which draws the forms and charts, is not thread-safe.
 set -euo pipefail
 cd "$(dirname "$0")"
 
@@ -15,5 +16,5 @@ trap 'kill $server' EXIT
 for i in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/8733) 2>/dev/null && break; sleep 0.2; done
 
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
-MONO_IOMAP=all LD_PRELOAD="$PWD/stubs/pty_modem_lines.so" timeout 900 \
-  mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/TreeSensorLive.Tests.dll
+MONO_IOMAP=all LD_PRELOAD="$PWD/stubs/pty_modem_lines.so" timeout 300 \
+  mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/TreeSensorLive.Tests.dll -parallel none
