@@ -130,11 +130,11 @@ Public Class frmGraph
 
         _strCom = cboCOMPort.SelectedItem.ToString
 
+        _blnExit = False
         trd = New System.Threading.Thread(AddressOf Me.RunGraph)
         trd.IsBackground = True
         trd.Start()
 
-        _blnExit = False
         cboCOMPort.Enabled = False
         cmdReadSensor.Enabled = False
 

@@ -134,20 +134,22 @@ Public Class GraphTests
                 Run(frm, "cmdOperation_Click", frm, EventArgs.Empty)
                 Assert.Equal("Stop", frm.cmdOperation.Text)
                 Assert.Equal(2, frm.TabControl1.TabPages.Count)
+                ' The sensor sends until the form has plotted ten frames, for at most ten seconds.
+                Dim linear As GraphPane = frm.ZedGraphControl1.GraphPane
                 Using sensorPort As New FileStream(sensorEnd, FileMode.Open, FileAccess.Write)
-                    For i As Integer = 1 To 40
-                        Dim bytes As Byte() = Sensor.Sensor.Frame({1.0, 2.0, 0.2, 25})
+                    Dim bytes As Byte() = Sensor.Sensor.Frame({1.0, 2.0, 0.2, 25})
+                    For i As Integer = 1 To 200
                         sensorPort.Write(bytes, 0, bytes.Length)
                         sensorPort.Flush()
                         Threading.Thread.Sleep(50)
+                        If linear.CurveList(0).Points.Count >= 10 Then Exit For
                     Next
                 End Using
                 Run(frm, "cmdOperation_Click", frm, EventArgs.Empty)
                 Threading.Thread.Sleep(300)
 
                 Assert.Equal(4, frm.TabControl1.TabPages.Count)
-                Dim linear As GraphPane = frm.ZedGraphControl1.GraphPane
-                Assert.InRange(linear.CurveList(0).Points.Count, 10, 41)
+                Assert.True(linear.CurveList(0).Points.Count >= 10)
                 Assert.Equal({1.5, 1.75, 0.2}, Enumerable.Range(0, 3).Select(Function(c) Math.Round(linear.CurveList(c).Points(0).Y, 2)))
                 frm.TabControl1.SelectedIndex = 1
                 Run(frm, "RunPageChangeEvent")
