@@ -576,7 +576,7 @@ Public Class frmGraph
 
     Private Sub txtAdjustX_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAdjustY.ValueChanged, txtAdjustX.ValueChanged
         If IsNumeric(txtAdjustX.Value) Then
-            dblAdjustX = CDbl(txtAdjustX.Text)
+            dblAdjustX = CDbl(txtAdjustX.Value)
         End If
         If IsNumeric(txtAdjustY.Text) Then
             dblAdjustY = Convert.ToDouble(txtAdjustY.Value)

@@ -127,8 +127,8 @@ Public Class GraphTests
                     Threading.Thread.Sleep(50)
                 Loop
                 Dim frm As frmGraph = NewGraphForm()
-                frm.txtAdjustX.Value = 0.5D
                 frm.txtAdjustY.Value = -0.25D
+                frm.txtAdjustX.Value = 0.5D
                 frm.cboCOMPort.Items.Add(device)
                 frm.cboCOMPort.SelectedIndex = 0
                 Run(frm, "cmdOperation_Click", frm, EventArgs.Empty)
