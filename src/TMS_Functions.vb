@@ -55,7 +55,7 @@ Public Module TMS_Functions
             timeCounter = timeCounter + timeError
             ' Rounds half to even, so 1500 gives 2.
             [sByte] = timeCounter / 1000
-            timeCounter = timeCounter - [sByte]
+            timeCounter = timeCounter - [sByte] * 1000
 
             ' The sum must stay within 0..255, or the Byte assignment throws.
             arrCurTemp(0) = lngSample + [sByte]

@@ -18,7 +18,7 @@ Partial Public Class TreeSensorProcess
             Dim fs As New FileStream(sr.FileName, FileMode.Open)
             Dim b_informationheader(255) As Byte
             fs.Read(b_informationheader, 0, b_informationheader.Length)
-            Dim b_Data(CInt(fs.Length - b_informationheader.Length)) As Byte
+            Dim b_Data(CInt(fs.Length - b_informationheader.Length) - 1) As Byte
             fs.Read(b_Data, 0, b_Data.Length)
             fs.Close()
 

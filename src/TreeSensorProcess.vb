@@ -501,8 +501,10 @@ Partial Public Class TreeSensorProcess
                 Direction = Math.Atan2(DY1, Math.Abs(DX1)) * 180 / Math.PI + 270
             End If
             Direction += sr.NorthOffset
-            ' VB Mod keeps the sign of the dividend: 370 becomes 10, but -30 stays -30.
+            ' VB Mod keeps the sign of the dividend, so 370 becomes 10 and a negative bearing is
+            ' turned up by 360: -30 becomes 330.
             Direction = Direction Mod 360
+            If Direction < 0 Then Direction += 360
 
             Dim delta As Double = Math.Sqrt((DX1 * DX1) + (DY1 * DY1))
 
@@ -687,7 +689,7 @@ Partial Public Class TreeSensorProcess
 
             fs.Read(b_informationheader, 0, b_informationheader.Length)
 
-            Dim b_Data(CInt(fs.Length - b_informationheader.Length)) As Byte
+            Dim b_Data(CInt(fs.Length - b_informationheader.Length) - 1) As Byte
 
 
             fs.Read(b_Data, 0, b_Data.Length)

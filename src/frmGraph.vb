@@ -130,6 +130,7 @@ Public Class frmGraph
 
         _strCom = cboCOMPort.SelectedItem.ToString
 
+        If Not trd Is Nothing Then trd.Join()
         _blnExit = False
         trd = New System.Threading.Thread(AddressOf Me.RunGraph)
         trd.IsBackground = True
@@ -191,6 +192,7 @@ Public Class frmGraph
         Dim inData(25) As Byte
         Dim myDataTemp As Byte()
         Dim intFailedReadCount As Integer
+        Dim intRead As Integer
 
         Try
 
@@ -210,7 +212,8 @@ Public Class frmGraph
             End With
         Catch ex As Exception
             MsgBox("There was an error accessing the sensor.  Please check the port selected, check sensor is plugged in, check TMS is turned on and try again.")
-            _blnExit = False
+            _blnExit = True
+            Me.BeginInvoke(New MethodInvoker(AddressOf StartEndOperation))
         End Try
 
         intFailedReadCount = 0
@@ -224,21 +227,23 @@ Public Class frmGraph
                 Thread.Sleep(50)
 
                 Try
-                    port.Read(inData, 0, inData.Length)
+                    intRead = port.Read(inData, 0, inData.Length)
                     intFailedReadCount = 0
                 Catch ex As Exception
+                    intRead = 0
                     If intFailedReadCount >= 2 Then
                         MsgBox("Unable to read from COM Port.  Please check all cables and try again. Error detail : " & ex.Message)
-                        StartEndOperation()
+                        _blnExit = True
+                        Me.BeginInvoke(New MethodInvoker(AddressOf StartEndOperation))
                     End If
                     intFailedReadCount = intFailedReadCount + 1
                 End Try
 
-                For i = 0 To inData.Length - 13
+                For i = 0 To intRead - 13
                     If inData(i) = 2 And inData(i + 1) = 128 And inData(i + 2) = 2 And inData(i + 3) = 1 And inData(i + 12) = 3 Then
                         ReDim myDataTemp(6)
                         Array.Copy(inData, i + 4, myDataTemp, 0, myDataTemp.Length)
-                        extractvalues(myDataTemp)
+                        If Not _blnExit Then Me.BeginInvoke(New Action(Of Byte())(AddressOf extractvalues), New Object() {myDataTemp})
                         Exit For
                     End If
                 Next
@@ -666,6 +671,7 @@ Public Class frmGraph
 
     Private Sub cmdProcess_Click(sender As System.Object, e As System.EventArgs) Handles cmdProcess.Click
 
+        If _sPathOriginal = "" Then Exit Sub
         Dim strFiles() As String = Directory.GetFiles(_sPathOriginal)
 
         For iFilecount As Integer = 0 To strFiles.Length - 1
@@ -694,7 +700,7 @@ Public Class frmGraph
                 dateValue = conVersionDate
             End If
 
-            Dim dataSet(CInt((fs.Length - 256))) As Byte
+            Dim dataSet(CInt((fs.Length - 256)) - 1) As Byte
             fs.Read(dataSet, 0, dataSet.Length)
             fs.Close()
             fs = Nothing
@@ -814,7 +820,7 @@ Public Class frmGraph
                 dateValue = conVersionDate
             End If
 
-            Dim dataSet(CInt((fs.Length - 256))) As Byte
+            Dim dataSet(CInt((fs.Length - 256)) - 1) As Byte
             fs.Read(dataSet, 0, dataSet.Length)
             fs.Close()
             fs = Nothing

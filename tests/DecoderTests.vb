@@ -20,6 +20,12 @@ Public Class DecoderTests
         Assert.Equal(New Byte() {50, 0, 4, 1 + 8, 5, 0, 6}, records(2))
         Assert.Equal(New Byte() {50, 0, 7, 16, 8, 0, 9}, records(3))
         Assert.Equal({&HABC, &H12}, temps)
+
+        ' A time error of 500 thousandths of a millisecond a sample puts one more millisecond on
+        ' every second sample.
+        records.Clear()
+        decodeTMS_Mode4_MeasData(block.Concat(block).ToArray(), 500, 20, records, temps)
+        Assert.Equal(New Byte() {50, 51, 50, 51, 50, 51, 50, 51}, records.Select(Function(r) r(0)))
     End Sub
 
     <Fact>

@@ -42,6 +42,32 @@ Friend Module Driver
         timer.Start()
     End Sub
 
+    ''' <summary>
+    ''' Waits for a message box, on whichever thread shows it, for at most fifteen seconds; closes
+    ''' it and returns its text.
+    ''' </summary>
+    Public Function Dismiss() As String
+        For i As Integer = 1 To 300
+            Application.DoEvents()
+            Dim box As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+            If box IsNot Nothing Then
+                box.BeginInvoke(New MethodInvoker(AddressOf box.Close))
+                Return Field(box, "msgbox_text")
+            End If
+            Threading.Thread.Sleep(50)
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>Handles this thread's messages until the condition holds, for at most five seconds.</summary>
+    Public Sub PumpUntil(ByVal condition As Func(Of Boolean))
+        Dim until As Date = Now.AddSeconds(5)
+        Do Until condition() OrElse Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
     ''' <summary>A folder of its own for one test.</summary>
     Public Function NewFolder() As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "tsl-" & Guid.NewGuid().ToString("N"))

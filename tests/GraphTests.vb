@@ -79,6 +79,9 @@ Public Class GraphTests
         Tsw(IO.Path.Combine(tin, "a.tsw"), startAt, 8, Function(i) {0.2, -0.4, 0.2, 300})
         Tsw(IO.Path.Combine(tin, "b.tsw"), startAt, 4, Function(i) {-1.0, 1.0, 0, 300})
         Dim frm As frmGraph = NewGraphForm()
+        ' Process before an input folder is chosen does nothing.
+        Run(frm, "cmdProcess_Click", frm, EventArgs.Empty)
+        Assert.Equal("", frm.lblFiles.Text)
         Answer(frm.FolderBrowserDialog1, tin)
         Run(frm, "cmdConvert_Click", frm, EventArgs.Empty)
         Answer(frm.FolderBrowserDialog2, tout)
@@ -127,6 +130,7 @@ Public Class GraphTests
                     Threading.Thread.Sleep(50)
                 Loop
                 Dim frm As frmGraph = NewGraphForm()
+                Dim handle As IntPtr = frm.Handle
                 frm.txtAdjustY.Value = -0.25D
                 frm.txtAdjustX.Value = 0.5D
                 frm.cboCOMPort.Items.Add(device)
@@ -142,11 +146,13 @@ Public Class GraphTests
                         sensorPort.Write(bytes, 0, bytes.Length)
                         sensorPort.Flush()
                         Threading.Thread.Sleep(50)
+                        Application.DoEvents()
                         If linear.CurveList(0).Points.Count >= 10 Then Exit For
                     Next
                 End Using
                 Run(frm, "cmdOperation_Click", frm, EventArgs.Empty)
                 Threading.Thread.Sleep(300)
+                Application.DoEvents()
 
                 Assert.Equal(4, frm.TabControl1.TabPages.Count)
                 Assert.True(linear.CurveList(0).Points.Count >= 10)
@@ -158,8 +164,21 @@ Public Class GraphTests
                 Run(frm, "RunPageChangeEvent")
                 Assert.Equal(linear.CurveList(0).Points.Count, frm.DataGridView1.RowCount - 1)
                 Assert.Equal({"1.500", "1.750", "25"}, {frm.DataGridView1(2, 0).Value, frm.DataGridView1(3, 0).Value, frm.DataGridView1(6, 0).Value})
+
+                ' A silent sensor, whose reads time out, then a port that can't be opened: each ends the
+                ' reading with one message, and the window is ready to start again.
+                frm.TabControl1.SelectedIndex = 0
+                For Each message As String In {"Unable to read from COM Port.", "There was an error accessing the sensor."}
+                    Run(frm, "cmdOperation_Click", frm, EventArgs.Empty)
+                    Assert.StartsWith(message, Dismiss())
+                    PumpUntil(Function() frm.cmdOperation.Text = "Start")
+                    Assert.True(CType(Field(frm, "trd"), Threading.Thread).Join(1000))
+                    Assert.Equal(4, frm.TabControl1.TabPages.Count)
+                    If Not socat.HasExited Then socat.Kill()
+                    socat.WaitForExit()
+                Next
             Finally
-                socat.Kill()
+                If Not socat.HasExited Then socat.Kill()
             End Try
         End Using
     End Sub
