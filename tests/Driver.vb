@@ -47,21 +47,19 @@ Friend Module Driver
     ''' it and returns its text.
     ''' </summary>
     Public Function Dismiss() As String
-        For i As Integer = 1 To 300
-            Application.DoEvents()
-            Dim box As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-            If box IsNot Nothing Then
-                box.BeginInvoke(New MethodInvoker(AddressOf box.Close))
-                Return Field(box, "msgbox_text")
-            End If
-            Threading.Thread.Sleep(50)
-        Next
-        Return ""
+        Dim box As Form = Nothing
+        PumpUntil(Function()
+                      box = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                      Return box IsNot Nothing
+                  End Function, 15)
+        If box Is Nothing Then Return ""
+        box.BeginInvoke(New MethodInvoker(AddressOf box.Close))
+        Return Field(box, "msgbox_text")
     End Function
 
-    ''' <summary>Handles this thread's messages until the condition holds, for at most five seconds.</summary>
-    Public Sub PumpUntil(ByVal condition As Func(Of Boolean))
-        Dim until As Date = Now.AddSeconds(5)
+    ''' <summary>Handles this thread's messages until the condition holds, for at most the given seconds.</summary>
+    Public Sub PumpUntil(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 5)
+        Dim until As Date = Now.AddSeconds(seconds)
         Do Until condition() OrElse Now > until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
