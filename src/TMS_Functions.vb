@@ -17,7 +17,6 @@ Public Module TMS_Functions
         ' per sample. Every sample becomes one 7-byte record in arrDataSet, and the bytes after
         ' the sample area become 12-bit values in arrTemp. Returns 1, or 0 with nothing added when
         ' the input is under 17 bytes.
-        Dim result As Integer = 1
         Dim stpByteCount As Integer = 0
         Dim sampleIdx As Integer
         ' sampleRate must not be zero. The "/" is floating division rounded on assignment, so 100
@@ -100,29 +99,29 @@ Public Module TMS_Functions
             For ByteArrayCounter As Integer = stpByteCount To inputField.Length - 3 Step 3
                 Dim firstByte As Integer = inputField(ByteArrayCounter + 0)
                 Dim secondByte As Integer = inputField(ByteArrayCounter + 1)
-                Dim fourteenbyte As Integer = 0
+                Dim twelveBitValue As Integer = 0
                 ' Result is firstByte * 16 + (secondByte >> 4), so &HAB, &HC0 gives &HABC.
                 For a As Integer = 4 To 7
                     If ExamineBit(secondByte, a) = True Then
-                        fourteenbyte = fourteenbyte Or 2 ^ (a - 4)
+                        twelveBitValue = twelveBitValue Or 2 ^ (a - 4)
                     End If
                 Next
                 For a As Integer = 0 To 3
                     If ExamineBit(firstByte, a) = True Then
-                        fourteenbyte = fourteenbyte Or 2 ^ (a + 4)
+                        twelveBitValue = twelveBitValue Or 2 ^ (a + 4)
                     End If
                 Next
                 For a As Integer = 4 To 7
                     If ExamineBit(firstByte, a) = True Then
-                        fourteenbyte = fourteenbyte Or 2 ^ (a + 4)
+                        twelveBitValue = twelveBitValue Or 2 ^ (a + 4)
                     End If
                 Next
-                arrTemp.Add(fourteenbyte)
+                arrTemp.Add(twelveBitValue)
 
             Next
         End If
 
-        Return result
+        Return 1
 
     End Function
 
@@ -165,28 +164,28 @@ Public Module TMS_Functions
     ''' bits. A size of 8 or less returns b2 alone.
     ''' </summary>
     Public Function combinetoNbit(ByVal intTotalSize As Integer, ByVal b1 As Byte, ByVal b2 As Byte) As Integer
-        Dim completedIntBut9Digit As Integer
-        completedIntBut9Digit = b2
+        Dim combinedValue As Integer
+        combinedValue = b2
         For a As Integer = 0 To intTotalSize - 9
             If ExamineBit(b1, a) = True Then
-                completedIntBut9Digit = completedIntBut9Digit Or 2 ^ (a + 8)
+                combinedValue = combinedValue Or 2 ^ (a + 8)
             End If
         Next
-        combinetoNbit = completedIntBut9Digit
+        combinetoNbit = combinedValue
     End Function
 
     ''' <summary>
     ''' Takes six bits of b1, so the result spans bits 0-13, up to 16383.
     ''' </summary>
     Public Function combineto13bit(ByVal b1 As Byte, ByVal b2 As Byte) As Integer
-        Dim completedIntBut9Digit As Integer
-        completedIntBut9Digit = b2
+        Dim combinedValue As Integer
+        combinedValue = b2
         For a As Integer = 0 To 5
             If ExamineBit(b1, a) = True Then
-                completedIntBut9Digit = completedIntBut9Digit Or 2 ^ (a + 8)
+                combinedValue = combinedValue Or 2 ^ (a + 8)
             End If
         Next
-        combineto13bit = completedIntBut9Digit
+        combineto13bit = combinedValue
     End Function
 
     ''' <summary>
