@@ -206,8 +206,8 @@ Public Class frmGraph
                 .StopBits = StopBits.One                ' compat w/older versions of VB6
                 .Parity = Parity.None                   ' None
                 .Handshake = Handshake.RequestToSend    ' rts hardware handshake, assumed enabled on sensor
-                .WriteTimeout = Int32.Parse(3000)       ' in milliseconds
-                .ReadTimeout = Int32.Parse(3000)        ' in milliseconds
+                .WriteTimeout = 3000                    ' in milliseconds
+                .ReadTimeout = 3000                     ' in milliseconds
                 .Open()                                 ' open the com port
             End With
         Catch ex As Exception
@@ -607,7 +607,7 @@ Public Class frmGraph
         DataGridView1.Rows.Clear()
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoScaleLinear.CheckedChanged, txtMin.TextChanged, txtMax.TextChanged
+    Private Sub chkAutoScaleLinear_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoScaleLinear.CheckedChanged, txtMin.TextChanged, txtMax.TextChanged
         txtMax.Enabled = Not chkAutoScaleLinear.Checked
         txtMin.Enabled = Not chkAutoScaleLinear.Checked
         If Not myPaneTilt Is Nothing Then
@@ -681,26 +681,26 @@ Public Class frmGraph
             Dim strPath As String = strFiles(iFilecount)
             Dim fs = New FileStream(strPath, FileMode.Open)
             Dim header(255) As Byte
-            Dim conVersionDate As New Date
+            Dim conversionDate As New Date
             Dim dateValue As New Date
             fs.Read(header, 0, header.Length)
             Dim subHeaderConversionDate As String = Encoding.ASCII.GetString(header, 130, 6)
             Dim subHeaderConversionTime As String = String.Empty
             If IsNumeric(subHeaderConversionDate) Then
-                conVersionDate = New Date(CInt("20" & subHeaderConversionDate.Substring(4, 2)), CInt(subHeaderConversionDate.Substring(2, 2)), CInt(subHeaderConversionDate.Substring(0, 2)))
+                conversionDate = New Date(CInt("20" & subHeaderConversionDate.Substring(4, 2)), CInt(subHeaderConversionDate.Substring(2, 2)), CInt(subHeaderConversionDate.Substring(0, 2)))
             End If
             subHeaderConversionTime = Encoding.ASCII.GetString(header, 137, 11)
             If IsNumeric(subHeaderConversionTime) Then
-                conVersionDate = conVersionDate.AddHours(subHeaderConversionTime.Substring(0, 2))
-                conVersionDate = conVersionDate.AddMinutes(subHeaderConversionTime.Substring(2, 2))
-                conVersionDate = conVersionDate.AddSeconds(subHeaderConversionTime.Substring(4))
+                conversionDate = conversionDate.AddHours(subHeaderConversionTime.Substring(0, 2))
+                conversionDate = conversionDate.AddMinutes(subHeaderConversionTime.Substring(2, 2))
+                conversionDate = conversionDate.AddSeconds(subHeaderConversionTime.Substring(4))
             End If
 
-            If conVersionDate <> Nothing Then
-                dateValue = conVersionDate
+            If conversionDate <> Nothing Then
+                dateValue = conversionDate
             End If
 
-            Dim dataSet(CInt((fs.Length - 256)) - 1) As Byte
+            Dim dataSet(CInt(fs.Length - header.Length) - 1) As Byte
             fs.Read(dataSet, 0, dataSet.Length)
             fs.Close()
             fs = Nothing
@@ -801,26 +801,26 @@ Public Class frmGraph
             Dim strPath As String = strFiles(iFilecount)
             Dim fs = New FileStream(strPath, FileMode.Open)
             Dim header(255) As Byte
-            Dim conVersionDate As New Date
+            Dim conversionDate As New Date
             Dim dateValue As New Date
             fs.Read(header, 0, header.Length)
             Dim subHeaderConversionDate As String = Encoding.ASCII.GetString(header, 130, 6)
             Dim subHeaderConversionTime As String = String.Empty
             If IsNumeric(subHeaderConversionDate) Then
-                conVersionDate = New Date(CInt("20" & subHeaderConversionDate.Substring(4, 2)), CInt(subHeaderConversionDate.Substring(2, 2)), CInt(subHeaderConversionDate.Substring(0, 2)))
+                conversionDate = New Date(CInt("20" & subHeaderConversionDate.Substring(4, 2)), CInt(subHeaderConversionDate.Substring(2, 2)), CInt(subHeaderConversionDate.Substring(0, 2)))
             End If
             subHeaderConversionTime = Encoding.ASCII.GetString(header, 137, 11)
             If IsNumeric(subHeaderConversionTime) Then
-                conVersionDate = conVersionDate.AddHours(subHeaderConversionTime.Substring(0, 2))
-                conVersionDate = conVersionDate.AddMinutes(subHeaderConversionTime.Substring(2, 2))
-                conVersionDate = conVersionDate.AddSeconds(subHeaderConversionTime.Substring(4))
+                conversionDate = conversionDate.AddHours(subHeaderConversionTime.Substring(0, 2))
+                conversionDate = conversionDate.AddMinutes(subHeaderConversionTime.Substring(2, 2))
+                conversionDate = conversionDate.AddSeconds(subHeaderConversionTime.Substring(4))
             End If
 
-            If conVersionDate <> Nothing Then
-                dateValue = conVersionDate
+            If conversionDate <> Nothing Then
+                dateValue = conversionDate
             End If
 
-            Dim dataSet(CInt((fs.Length - 256)) - 1) As Byte
+            Dim dataSet(CInt(fs.Length - header.Length) - 1) As Byte
             fs.Read(dataSet, 0, dataSet.Length)
             fs.Close()
             fs = Nothing
