@@ -84,7 +84,7 @@ Partial Public Class TreeSensorProcess
         Dim uppervariancetotal As Double
         Dim blsw As StreamWriter
         Dim blstringbuilder As System.Text.StringBuilder
-        Dim spellingmistakes As List(Of Integer)
+        Dim flaggedIndices As List(Of Integer)
 
         ' This runs only when GetValidPoints is called before ProcessReport has set Filedirectory.
         ' The debug and CSV files then go to the directory part of the fixed path.
@@ -174,8 +174,7 @@ Partial Public Class TreeSensorProcess
         ' neighbour on each side, so the final pass also drops the record after a jump. The
         ' reference resets at every multiple of POINTS_TO_GROUP, so the first index of a group is
         ' never flagged by its own jump.
-        spellingmistakes = New List(Of Integer)
-        'messes with the spelling of values doesn't need to be too accurate though.
+        flaggedIndices = New List(Of Integer)
         For Each data_set As Byte() In arrDataSet
             countratio = countratio + 1
 
@@ -211,9 +210,9 @@ Partial Public Class TreeSensorProcess
 
             If Math.Abs(Math.Abs(lastvalidresultant) - Math.Abs(resultant)) > CONST_MAX_VECTOR_CHANGE Then
 
-                spellingmistakes.Add(preservecount - 1)
-                spellingmistakes.Add(preservecount)
-                spellingmistakes.Add(preservecount + 1)
+                flaggedIndices.Add(preservecount - 1)
+                flaggedIndices.Add(preservecount)
+                flaggedIndices.Add(preservecount + 1)
 
             Else
 
@@ -298,7 +297,7 @@ Partial Public Class TreeSensorProcess
                     ' Or evaluates both sides. A record counts as a spike either for its own jump
                     ' or for being flagged in the first pass. Each spike index is appended to
                     ' strSpike and blnSpike is set; neither is cleared in this function.
-                    If Math.Abs(Math.Abs(lastvalidresultant) - Math.Abs(resultant)) > CONST_MAX_VECTOR_CHANGE Or spellingmistakes.Contains(preservecount) = True Then
+                    If Math.Abs(Math.Abs(lastvalidresultant) - Math.Abs(resultant)) > CONST_MAX_VECTOR_CHANGE Or flaggedIndices.Contains(preservecount) = True Then
                         strSpike &= (preservecount) & ","
                         startrecincrement = startrecincrement + 1
                         blnSpike = True
@@ -320,7 +319,7 @@ Partial Public Class TreeSensorProcess
 
 
                         'add wierdness so icon shows up.
-                        For j As Integer = 1 To 4
+                        For j As Integer = 1 To POINTS_TO_GROUP
                             mypoints.Add(0, 0)
                             If writediff = True And includeifnotused = True Then
 
@@ -668,7 +667,7 @@ Partial Public Class TreeSensorProcess
 
         ' Files are counted from 1 and GetValidPoints compares this count with intMax, so a match
         ' happens only on the last file and only when there are at most ten details.
-        Dim dblSensorReading As Integer = 1
+        Dim intFileCounter As Integer = 1
         Dim myPointCount As Integer = 1
 
         For Each sr As Global.TreeSensorLive.ServiceReference1.SensorReadingDetail1 In top10
@@ -711,7 +710,7 @@ Partial Public Class TreeSensorProcess
             Dim returnstring As String = ""
             ' THIS IS THE POINT WHERE IT CALCULATES THE TILTS OF GRAPHS
 
-            myptspair = GetValidPoints(dataset, intMax, dblSensorReading, blnDummy, dummystring, returnstring)
+            myptspair = GetValidPoints(dataset, intMax, intFileCounter, blnDummy, dummystring, returnstring)
             For Each pp As ZedGraph.PointPair In myptspair
                 ' (0,0) is the spike marker from GetValidPoints. It is mapped to zero offset, so
                 ' it plots at the origin rather than at minus the average.
@@ -783,10 +782,10 @@ Partial Public Class TreeSensorProcess
                 If TR.YReading < dblMinValue Then dblMinValue = TR.YReading
 
 
-                rPPL.Add(CDbl(TR.XReading), CDbl(TR.YReading))
+                rPPL.Add(TR.XReading, TR.YReading)
                 myPointCount = myPointCount + 1
             Next
-            dblSensorReading = dblSensorReading + 1
+            intFileCounter = intFileCounter + 1
         Next
 
         Return rPPL
@@ -930,17 +929,14 @@ Partial Public Class TreeSensorProcess
 
     End Sub
 
-    Private Sub AddCircle(ByRef myPane As ZedGraph.GraphPane, ByVal DCircumference As Double)
+    Private Sub AddCircle(ByRef myPane As ZedGraph.GraphPane, ByVal dblRadius As Double)
 
         'This adds circle to the chart and sets the colour too.
         Dim myCurve As ZedGraph.LineItem
 
         ' RadarPointList spreads its points evenly round a circle, so 20 points at the same value
-        ' form a ring, and smoothing rounds off the corners. The passed value is used as the
-        ' radius.
+        ' form a ring, and smoothing rounds off the corners.
         Dim RPL As New ZedGraph.RadarPointList
-        Dim dblRadius As Double
-        dblRadius = Convert.ToDouble(DCircumference)
         For i As Integer = 0 To 19
             RPL.Add(dblRadius, 1)
         Next
